@@ -70,12 +70,13 @@ Class CsvDataReader
                             If Not QuotedData Is Nothing Then
                                 j = 0
                                 i = 0
-                                ' Column types come from the first data row alone: a date gives
-                                ' DateTime, a number gives Double, and anything else gives String.
+                                ' Column types come from the first data row alone: a date that is
+                                ' not a number gives DateTime ("120.5" also parses as a date), a
+                                ' number gives Double, and anything else gives String.
                                 ' Values past the last name are ignored.
                                 For Each source In QuotedData
                                     If i < columns.Count Then
-                                        If IsDate(source) = True Then
+                                        If IsDate(source) = True AndAlso IsNumeric(source) = False Then
                                             reportManager.dtProcessed.Columns.Add(columns(i).ToString(), System.Type.GetType("System.DateTime"))
                                         ElseIf IsNumeric(source) = True Then
                                             reportManager.dtProcessed.Columns.Add(columns(i).ToString(), System.Type.GetType("System.Double"))

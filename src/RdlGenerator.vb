@@ -514,8 +514,8 @@ Friend Class RdlGenerator
 
 	''' <summary>
 	''' Checks whether the chart settings are usable. Only the first entry of the data value
-	''' list and of the category list is inspected. An empty category list, or a first category
-	''' with an empty CategoryGroupInternalExpressionName, gives False. Any exception also gives
+	''' list and of the category list is inspected. An empty list, or a first entry with an empty
+	''' internal expression, gives False. Any exception also gives
 	''' False, after a message box and a log entry.
 	''' </summary>
 	Private Function ValidateChartInputData()
@@ -533,7 +533,7 @@ Friend Class RdlGenerator
 				blnIsChartEnabled = False
 			End If
 			If Me.lstChartCategoryProperties.Count > 0 Then
-				If Me.lstChartCategoryProperties(0).CategoryGroupInternalExpressionName <> "" Then
+				If blnIsChartEnabled AndAlso Me.lstChartCategoryProperties(0).CategoryGroupInternalExpressionName <> "" Then
 					blnIsChartEnabled = True
 				Else
 					blnIsChartEnabled = False

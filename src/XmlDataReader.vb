@@ -15,6 +15,7 @@ Friend Class XmlDataReader
             ' New containers each call, so columns from an earlier file never carry over.
             reportManager.dsReportDataSet = New DataSet
             reportManager.dtProcessed = New DataTable
+            _dsSourceDataSet = New DataSet
 
             _dsSourceDataSet.ReadXml(sourceXMLFilePath)
 
