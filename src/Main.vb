@@ -152,6 +152,7 @@ Public Class Main
             End Using
             If msReportDefinition Is Nothing Then Exit Sub
             ViewerForm = New frmMain(Me)
+            ViewerForm.rvMain.Messages = New CustomReportViewerMessages()
             ShowReport(msReportDefinition, dtProcessed)
             ViewerForm.ShowDialog()
         Catch ex As Exception
@@ -297,7 +298,6 @@ Public Class Main
 
     Friend Sub ShowReportWithoutRefresh(ByVal rdlDefinition As Stream, ByVal dataTable As DataTable)
         With ViewerForm.rvMain
-            .Messages = New CustomReportViewerMessages()
             .LocalReport.LoadReportDefinition(rdlDefinition)
             .LocalReport.DataSources.Clear()
             .LocalReport.DataSources.Add(New Microsoft.Reporting.WinForms.ReportDataSource(ReportGenerator.DatasetName, dataTable))

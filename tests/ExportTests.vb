@@ -60,11 +60,6 @@ Public Class ExportTests
         Return rows
     End Function
 
-    Private Function Log() As String
-        Dim logFile As String = Path.Combine(_folder, "Pelvera RVM - Error Log.txt")
-        Return If(File.Exists(logFile), File.ReadAllText(logFile), "")
-    End Function
-
     <Fact>
     Public Sub CsvHoldsProductLineHeaderColumnNamesAndRows()
         Dim dialog As ExportOptions = Export("CSV", "sales.csv")
@@ -97,7 +92,7 @@ Public Class ExportTests
         Assert.StartsWith("Report Date|", header(2))
         Assert.Equal("Report Name|Fruit - Sales", header(3))
         Assert.Equal({"Apples|3", "Pears|4", "O'Neil plums|5"}, ReadTable("sales.mdb", "Fruit___Sales").ToArray())
-        Assert.Equal("", Log())
+        Assert.Equal("", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>
@@ -109,8 +104,8 @@ Public Class ExportTests
         Assert.Equal(4, ReadTable("sales.mdb", "Fruit___SalesHeader").Count)
         Assert.Equal(3, ReadTable("sales.mdb", "Fruit___Sales").Count)
         ' The data table is not checked for; only its Create Table fails.
-        Assert.DoesNotContain("CreateReportHeaderTable", Log())
-        Assert.Contains("CreateReportDataTable", Log())
+        Assert.DoesNotContain("CreateReportHeaderTable", ErrorLog.ReadText(_folder))
+        Assert.Contains("CreateReportDataTable", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>

@@ -39,11 +39,6 @@ Public Class MainTests
         Return lines
     End Function
 
-    Private Function Log() As String
-        Dim logFile As String = Path.Combine(_folder, "Pelvera RVM - Error Log.txt")
-        Return If(File.Exists(logFile), File.ReadAllText(logFile), "")
-    End Function
-
     <Fact>
     Public Sub CsvFileGivesTypedColumnsAndEveryRow()
         Dim reportManager As Main = NewManager()
@@ -54,7 +49,7 @@ Public Class MainTests
         Assert.Equal(GetType(DateTime), reportManager.dtProcessed.Columns("Sold On").DataType)
         Assert.Contains("<DataField>Sold On</DataField>", New StreamReader(reportManager.msReportDefinition).ReadToEnd())
         Assert.True(reportManager.ReportGenerator.IsDataCollected)
-        Assert.Equal("", Log())
+        Assert.Equal("", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>
@@ -105,7 +100,7 @@ Public Class MainTests
         Assert.Equal({"Apples", "Pears", "Plums"}, reportManager.dtProcessed.AsEnumerable().Select(Function(r) CStr(r("Product"))).ToArray())
         Assert.Equal(GetType(Double), reportManager.dtProcessed.Columns("Amount").DataType)
         Assert.Equal(3, reportManager.ReportGenerator.TotalRowsCountInDataTable)
-        Assert.Equal("", Log())
+        Assert.Equal("", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>
@@ -132,8 +127,8 @@ Public Class MainTests
         Dim reportManager As Main = NewManager()
         reportManager.CreateReportUsingCsvFile(Path.Combine(_folder, "missing.csv"))
 
-        Assert.Contains("ReadCsvFile", Log())
-        Assert.Contains("missing.csv", Log())
+        Assert.Contains("ReadCsvFile", ErrorLog.ReadText(_folder))
+        Assert.Contains("missing.csv", ErrorLog.ReadText(_folder))
         Assert.Null(reportManager.msReportDefinition)
     End Sub
 

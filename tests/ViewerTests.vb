@@ -37,11 +37,6 @@ Public Class ViewerTests
         Return _viewer.rvMain.Controls.OfType(Of TextBox)().First().Text
     End Function
 
-    Private Function Log() As String
-        Dim logFile As String = Path.Combine(_folder, "Pelvera RVM - Error Log.txt")
-        Return If(File.Exists(logFile), File.ReadAllText(logFile), "")
-    End Function
-
     ''' <summary>
     ''' Runs action while a timer hands each new dialog to answer; returns the dialogs' texts.
     ''' </summary>
@@ -120,13 +115,13 @@ Public Class ViewerTests
         Dim margins As Drawing.Printing.Margins = _viewer.rvMain.LocalReport.GetDefaultPageSettings().Margins
         Assert.Equal({100, 75, 60, 40}, {margins.Left, margins.Right, margins.Top, margins.Bottom})
         Assert.Equal(850, _viewer.rvMain.LocalReport.GetDefaultPageSettings().PaperSize.Width)
-        Assert.Equal("", Log())
+        Assert.Equal("", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>
     Public Sub DefinitionTheViewerCannotReadIsLogged()
         _reportManager.ShowReport(New MemoryStream(Text.Encoding.UTF8.GetBytes("not a report")), _reportManager.dtProcessed)
-        Assert.Contains("Pelvera RVM - Report Error", Log())
+        Assert.Contains("Pelvera RVM - Report Error", ErrorLog.ReadText(_folder))
     End Sub
 
     <Fact>
