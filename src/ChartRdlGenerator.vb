@@ -553,7 +553,7 @@ Friend Class ChartRdlGenerator
         Dim count As Integer
 
         Try
-            ReDim CreateChartSeriesGroupingStaticSeries.StaticMember(_reportGenerator.lstChartDataValueProperties.Count)
+            ReDim CreateChartSeriesGroupingStaticSeries.StaticMember(_reportGenerator.lstChartDataValueProperties.Count - 1)
             For count = 0 To _reportGenerator.lstChartDataValueProperties.Count - 1
                 ' Static member i and the series built at index i in CreateChartData come from the
                 ' same entry of lstChartDataValueProperties. The series label and its values stay
@@ -578,7 +578,7 @@ Friend Class ChartRdlGenerator
         CreateChartCategoryGroupings = New RDL.CategoryGroupingsType
         Dim count As Integer
         Try
-            ReDim CreateChartCategoryGroupings.CategoryGrouping(_reportGenerator.lstChartCategoryProperties.Count)
+            ReDim CreateChartCategoryGroupings.CategoryGrouping(_reportGenerator.lstChartCategoryProperties.Count - 1)
 
             ' One category grouping is built per category settings entry, in list order.
             For count = 0 To _reportGenerator.lstChartCategoryProperties.Count - 1
@@ -815,7 +815,7 @@ Friend Class ChartRdlGenerator
         Dim count As Integer
         Try
 
-            ReDim CreateChartData.ChartSeries(_reportGenerator.lstChartDataValueProperties.Count)
+            ReDim CreateChartData.ChartSeries(_reportGenerator.lstChartDataValueProperties.Count - 1)
 
             For count = 0 To _reportGenerator.lstChartDataValueProperties.Count - 1
 

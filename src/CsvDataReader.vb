@@ -58,12 +58,10 @@ Class CsvDataReader
                     If Not (QuotedData Is Nothing) Then
                         QuotedData = csvReader.ReadFields 'avoiding the first line in  TXT file which gives Report Name
                         If Not (QuotedData Is Nothing) Then
-                            ' Empty header cells are dropped, so the i-th value of a data row
-                            ' pairs with the i-th non-empty name.
+                            ' Every header cell keeps its place, so the i-th value of a data row
+                            ' pairs with the i-th name; a place with an empty name gets no column.
                             For Each source In QuotedData
-                                If source <> Nothing Then
-                                    columns.Add(source)
-                                End If
+                                columns.Add(source)
                             Next
                             source = ""
                             QuotedData = csvReader.ReadFields
@@ -75,7 +73,7 @@ Class CsvDataReader
                                 ' number gives Double, and anything else gives String.
                                 ' Values past the last name are ignored.
                                 For Each source In QuotedData
-                                    If i < columns.Count Then
+                                    If i < columns.Count AndAlso columns(i) <> Nothing Then
                                         If IsDate(source) = True AndAlso IsNumeric(source) = False Then
                                             reportManager.dtProcessed.Columns.Add(columns(i).ToString(), System.Type.GetType("System.DateTime"))
                                         ElseIf IsNumeric(source) = True Then
@@ -84,8 +82,8 @@ Class CsvDataReader
                                             reportManager.dtProcessed.Columns.Add(columns(i).ToString())
                                         End If
                                         initialProperties.Add(New ReportSettings.TableProperties(j, columns(i).ToString(), 2, True, True, False, True))
+                                        j += 1
                                     End If
-                                    j += 1
                                     i += 1
                                 Next
 
@@ -138,11 +136,16 @@ Class CsvDataReader
                                         For Each source In QuotedData
                                             If counter2 < columns.Count Then
                                                 ' The value is converted to the column's type when
-                                                ' it is assigned. This block catches only
-                                                ' MalformedLineException, so a value that fails to
-                                                ' convert goes to the outer Catch and the report
-                                                ' definition is not built.
-                                                CsvRow.Item((reportManager.dsReportDataSet.Tables.Item("Properties").Columns.Item(counter2)).ToString) = source
+                                                ' it is assigned. A value that does not convert, such
+                                                ' as an empty cell or text in a number column, leaves
+                                                ' the cell empty; text is logged.
+                                                If columns(counter2) <> Nothing Then
+                                                    Try
+                                                        CsvRow.Item(columns(counter2)) = source
+                                                    Catch ex As ArgumentException
+                                                        If source <> "" Then reportManager.WriteToLog(_myName, System.Reflection.MethodInfo.GetCurrentMethod.Name & " - Add value in DataTable", Err.Number.ToString(), ex.Message)
+                                                    End Try
+                                                End If
                                                 counter2 += 1
                                             End If
                                         Next
@@ -177,10 +180,11 @@ Class CsvDataReader
                 reportManager.ReportGenerator.lstTableInitialProperties = initialProperties
             End If
 
-            ' The previous definition is disposed before it is replaced, and it stays disposed if
-            ' generation below fails.
+            ' The previous definition is disposed and dropped before it is replaced, so none is
+            ' left if generation below fails.
             If Not (reportManager.msReportDefinition Is Nothing) Then
                 reportManager.msReportDefinition.Dispose()
+                reportManager.msReportDefinition = Nothing
             End If
 
             Try

@@ -2,8 +2,8 @@ Imports System
 Imports System.Globalization
 
 ''' <summary>
-''' A copy of the current thread culture whose decimal separator is always "."; every other number
-''' setting stays as in that culture.
+''' A copy of the current thread culture whose decimal separator is always "."; a group separator
+''' of "." becomes ",", and every other number setting stays as in that culture.
 ''' </summary>
 Class CustomCultureInfo
     Inherits System.Globalization.CultureInfo
@@ -26,6 +26,7 @@ Class CustomCultureInfo
 
             Dim nfi As NumberFormatInfo = CType(NumberFormat.Clone(), NumberFormatInfo)
             nfi.NumberDecimalSeparator = "."
+            If nfi.NumberGroupSeparator = "." Then nfi.NumberGroupSeparator = ","
             NumberFormat = nfi
 
         Catch ex As Exception

@@ -53,8 +53,9 @@ Class DataTableReader
                 'Set RDL definition
                 'Dispose it to clear the memory
                 If (Not reportManager.msReportDefinition Is Nothing) Then reportManager.msReportDefinition.Dispose()
-                ' The old stream is disposed first, so nothing may still be reading the
-                ' previous definition when this runs.
+                reportManager.msReportDefinition = Nothing
+                ' The old stream is disposed and dropped first, so nothing may still be reading
+                ' the previous definition when this runs, and none is left if generation fails.
                 reportManager.msReportDefinition = reportManager.GenerateRdl(lstTable)
 
                 'All done fine

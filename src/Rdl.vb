@@ -2,8 +2,7 @@
 ' ChartRdlGenerator, PageHeaderRdlGenerator and PageFooterRdlGenerator build and XmlSerializer
 ' writes; it holds only what those generators use. Every element takes the root's namespace. Where a
 ' type has ItemsElementName, entry i names the element that Items(i) is written as; otherwise the
-' element follows the item's type. Nothing in Items or in an array (the spare slot of
-' ReDim x(list.Count)) is written as no element.
+' element follows the item's type. Nothing in Items or in an array is written as no element.
 Imports System.Xml.Serialization
 
 Namespace Rdl

@@ -236,7 +236,7 @@ Friend Class TableRdlGenerator
         Dim objTableHeaderTableCells As New Rdl.TableCellsType
         Try
             ' Each cell filled below matches the entry at the same position in lstTableProperties.
-            ReDim objTableHeaderTableCells.TableCell(lstTableProperties.Count)
+            ReDim objTableHeaderTableCells.TableCell(lstTableProperties.Count - 1)
 
             ' The loop counter is the shared field Constants.miCellTextboxIndex, so it is
             ' overwritten for any other code reading it. After the loop it equals
@@ -408,7 +408,7 @@ Friend Class TableRdlGenerator
 
         Dim objTableFooterTableCells As New Rdl.TableCellsType
 
-        ReDim objTableFooterTableCells.TableCell(lstTableProperties.Count)
+        ReDim objTableFooterTableCells.TableCell(lstTableProperties.Count - 1)
 
         For Constants.miCellTextboxIndex = 0 To lstTableProperties.Count - 1
             objTableFooterTableCells.TableCell(Constants.miCellTextboxIndex) = CreateTableFooterTableCell(lstTableProperties(Constants.miCellTextboxIndex).ColumnName, Constants.miCellTextboxIndex)
@@ -592,7 +592,7 @@ Friend Class TableRdlGenerator
         Dim objTableDetailsTableCells As New Rdl.TableCellsType
         Dim index As Integer
         Try
-            ReDim objTableDetailsTableCells.TableCell(lstTableProperties.Count)
+            ReDim objTableDetailsTableCells.TableCell(lstTableProperties.Count - 1)
 
             For index = 0 To lstTableProperties.Count - 1
                 ' Each detail cell gets its column's hide and merge flags, and cell N reads
@@ -804,7 +804,7 @@ Friend Class TableRdlGenerator
         Dim index As Integer
 
         Try
-            ReDim objTableColumns.TableColumn(lstTableProperties.Count)
+            ReDim objTableColumns.TableColumn(lstTableProperties.Count - 1)
 
             For index = 0 To lstTableProperties.Count - 1
                 ' Widths are written in list order, one column per entry.
@@ -900,7 +900,7 @@ Friend Class TableRdlGenerator
 
         Dim objTableGroupHeaderTableCells As New Rdl.TableCellsType
 
-        ReDim objTableGroupHeaderTableCells.TableCell(lstTableProperties.Count)
+        ReDim objTableGroupHeaderTableCells.TableCell(lstTableProperties.Count - 1)
 
         For Constants.miCellTextboxIndex = 0 To lstTableProperties.Count - 1
             objTableGroupHeaderTableCells.TableCell(Constants.miCellTextboxIndex) = CreateTableGroupHeaderTableCell(lstTableProperties(Constants.miCellTextboxIndex).ColumnName, Constants.miCellTextboxIndex)

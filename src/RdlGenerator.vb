@@ -765,8 +765,8 @@ Friend Class RdlGenerator
 			dblCurrentTextboxTop = 0
 			intTotalReportHeadersCount = lstReportHeaders.Count
 			For iReportHeaderCounter = 0 To intTotalReportHeadersCount
-				' Only counts 0 to 10 have a Case, so lstReportHeaders must hold at most ten
-				' entries for the body to receive its report items.
+				' Counts 0 to 10 each have a Case; with more than ten headers the first ten
+				' are shown.
 				Select Case intTotalReportHeadersCount
 					Case 0
 						'Start of: <ReportItems></ReportItems>
@@ -943,7 +943,7 @@ Friend Class RdlGenerator
 						End With
 						dblCurrentTextboxTop = TextboxTopH9 + TextboxTopDifference
 						'End of: <ReportItems></ReportItems>
-					Case 10
+					Case Is >= 10
 						'Start of: <ReportItems></ReportItems>
 						With objReportItems
 							.Items = New Object() {CreateBodyTextboxHeaderNameH1(lstReportHeaders(0).HeaderName & ":"), _
@@ -1608,7 +1608,7 @@ Friend Class RdlGenerator
 
 		Try
 			'Start of: <Fields></Fields>
-			ReDim objFields.Field(lstTableProperties.Count)
+			ReDim objFields.Field(lstTableProperties.Count - 1)
 			For iCounter = 0 To lstTableProperties.Count - 1
 				' Each field's position matches its column's position in lstTableProperties.
 				' Its name is FIELD_NAME plus that position, and its DataField is the column

@@ -30,9 +30,10 @@ Friend Class XmlDataReader
                 reportManager.ReportGenerator.lstTableInitialProperties = lstFields
             End If
 
-            ' The old definition is disposed before it is replaced.
+            ' The old definition is disposed and dropped before it is replaced.
             If Not reportManager.msReportDefinition Is Nothing Then
                 reportManager.msReportDefinition.Dispose()
+                reportManager.msReportDefinition = Nothing
             End If
 
             reportManager.msReportDefinition = reportManager.GenerateRdl(lstFields)
@@ -68,9 +69,9 @@ Friend Class XmlDataReader
             For j = 0 To _dsSourceDataSet.Tables("Properties").Rows.Count - 1
                 drow = reportManager.dtProcessed.NewRow()
                 For Each dr In _dsSourceDataSet.Tables("Properties").Rows(j).GetChildRows("Properties_Property")
-                    ' Each child's first field names the column and its second is the value,
-                    ' so every record may only use field names the first record has.
-                    drow(dr(0).ToString) = dr(1)
+                    ' Each child's first field names the column and its second is the value;
+                    ' a field name the first record lacks has no column, and its value is skipped.
+                    If reportManager.dtProcessed.Columns.Contains(dr(0).ToString) Then drow(dr(0).ToString) = dr(1)
                 Next
                 reportManager.dtProcessed.Rows.Add(drow)
             Next

@@ -53,6 +53,18 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub CsvRowsWithAnEmptyOrTextCellInANumberColumnAreAllLoaded()
+        Dim reportManager As Main = NewManager()
+        reportManager.GenereateReportDefinitionUsingCsvFile(WriteFile("gaps.csv", {"Fruit sales", "Product,Amount", "Apples,3", "Pears,", "Plums,many", "Figs,4"}))
+
+        Assert.Equal({"3", "", "", "4"}, reportManager.dtProcessed.AsEnumerable().Select(Function(r) r("Amount").ToString()).ToArray())
+        Assert.Equal(4, reportManager.ReportGenerator.TotalRowsCountInDataTable)
+        Assert.Contains("<DataField>Amount</DataField>", New StreamReader(reportManager.msReportDefinition).ReadToEnd())
+        Assert.Contains("<many>", ErrorLog.ReadText(_folder))
+        Assert.DoesNotContain("<>", ErrorLog.ReadText(_folder))
+    End Sub
+
+    <Fact>
     Public Sub XmlReportsMadeOneAfterTheOtherShowOnlyTheirOwnRows()
         Dim reportManager As Main = NewManager()
         reportManager.GenereateReportDefinitionUsingXmlFile(WriteFile("first.xml", XmlLines("Apples", "Pears")))

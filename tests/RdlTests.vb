@@ -52,6 +52,10 @@ Public Class RdlTests
                                                       m.ChartCategoryPropertiesData("Chart1", "Regions", "=Fields!Region.Value", "=Fields!Region.Value")
                                                   End Sub)
         Dim invalidChart As XmlDocument = GenerateReport(Sub(m) m.IsChartEnabled = True)
+        Dim chartWithoutDataValue As XmlDocument = GenerateReport(Sub(m)
+                                                                      m.IsChartEnabled = True
+                                                                      m.ChartCategoryPropertiesData("Chart1", "Regions", "=Fields!Region.Value", "=Fields!Region.Value")
+                                                                  End Sub)
 
         Assert.Equal({"Region", "Amount"}, Values(table, "Report/Body/ReportItems/Table/Header/TableRows/TableRow/TableCells/TableCell/ReportItems/Textbox/Value"))
         Assert.Equal({"Region"}, Values(table, "Report/DataSets/DataSet/Fields/Field[@Name='Field0']/DataField"))
@@ -59,6 +63,27 @@ Public Class RdlTests
         Assert.Equal({"Pie"}, Values(chart, "Report/Body/ReportItems/Chart/Type"))
         Assert.Equal({"=Sum(Fields!Field1.Value)"}, Values(chart, "Report/Body/ReportItems/Chart/ChartData/ChartSeries/DataPoints/DataPoint/DataValues/DataValue/Value"))
         Assert.Equal({"Unable to show the chart, invalid chart settings!"}, Values(invalidChart, "Report/Body/ReportItems/Textbox/Value"))
+        Assert.Equal({"Unable to show the chart, invalid chart settings!"}, Values(chartWithoutDataValue, "Report/Body/ReportItems/Textbox/Value"))
+    End Sub
+
+    <Fact>
+    Public Sub UnderACommaDecimalCultureSizesKeepADotAndNumbersStayReadable()
+        Dim machineCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Dim chart As XmlDocument = GenerateReport(Sub(m)
+                                                          m.IsChartEnabled = True
+                                                          m.ChartDataValuePropertiesData("Chart1", "Amount", "=Sum(Fields!Amount.Value)")
+                                                          m.ChartCategoryPropertiesData("Chart1", "Regions", "=Fields!Region.Value", "=Fields!Region.Value")
+                                                      End Sub)
+
+            Assert.Equal({"0.15in"}, Values(chart, "Report/Body/ReportItems/Chart/Left"))
+            Assert.Equal({"0.4in"}, Values(chart, "Report/PageFooter/ReportItems/Line/Top"))
+            Assert.Equal("1,234.5", (1234.5).ToString("N1"))
+            Assert.Equal(1234.5, Double.Parse("1,234.5"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = machineCulture
+        End Try
     End Sub
 
 End Class
