@@ -187,10 +187,10 @@ Friend Class Exporter
                         ' Crate rows for the recordset
                         For Each dataRow In reportManager.dtProcessed.Rows
 
-                            ' rowCount counts rows already written, and the loop stops only
-                            ' once it exceeds TotalRecordCount. With TotalRecordCount = 2, at
-                            ' most three rows are written.
-                            If reportManager.ReportGenerator.TotalRecordCount < rowCount Then
+                            ' rowCount counts rows already written, and the loop stops once it
+                            ' reaches TotalRecordCount. With TotalRecordCount = 2, at most two
+                            ' rows are written.
+                            If reportManager.ReportGenerator.TotalRecordCount <= rowCount Then
                                 Exit For
                             End If
 
@@ -393,16 +393,15 @@ Friend Class Exporter
                         dataTableName = dataTableName.Substring(0, 50)
                     End If
 
-                    ' A failed header table does not stop the export; its False is overwritten
-                    ' by the data table result below.
+                    ' A failed header table does not stop the export, but the result stays False.
                     If Not CreateReportHeaderTable(exportFilePath, queryStr, dbConn, reportManager) Then
                         ExportAsMdb = False
+                    Else
+                        ExportAsMdb = True
                     End If
 
                     If Not CreateReportDataTable(exportFilePath, dataTableName, dbConn, reportManager) Then
                         ExportAsMdb = False
-                    Else
-                        ExportAsMdb = True
                     End If
 
                     dbConn.close()
@@ -413,10 +412,9 @@ Friend Class Exporter
                 End If
             End If
 
-            ' This Return replaces the value set from the table steps above. The caller gets
-            ' True whenever the file exists, even when a table could not be created or filled.
-            ' Only an exception before this line yields False.
-            Return IO.File.Exists(exportFilePath)
+            ' The caller gets True only when the file exists and both tables were created and
+            ' filled.
+            Return ExportAsMdb AndAlso IO.File.Exists(exportFilePath)
 
         Catch ex As Exception
             ExportAsMdb = False
@@ -504,9 +502,9 @@ Friend Class Exporter
                 If reportManager.ReportGenerator.TotalRowsCountInDataTable <> 0 Then
 6:                      For Each dataRow In reportManager.dtProcessed.Rows
 
-                        ' Same cap as the database export: rows stop once more than
-                        ' TotalRecordCount have been written.
-                        If reportManager.ReportGenerator.TotalRecordCount < rowCount Then
+                        ' Same cap as the database export: rows stop once TotalRecordCount
+                        ' have been written.
+                        If reportManager.ReportGenerator.TotalRecordCount <= rowCount Then
                             Exit For
                         End If
 
@@ -580,6 +578,10 @@ Friend Class Exporter
         Catch ex As Exception
             ExportAsCsv = False
             reportManager.WriteToLog(_myName, System.Reflection.MethodBase.GetCurrentMethod().Name, CStr(Err.Number), ex.Message)
+        Finally
+            If Not reportTable Is Nothing Then
+                reportTable.Close()
+            End If
         End Try
     End Function
 
@@ -698,13 +700,14 @@ Friend Class Exporter
                     ' Row classes alternate starting from Tr1: rowCount 0 gives Tr1 (#EEEEEE),
                     ' and rowCount 1 gives Tr0 (#FFFFFF).
                     For Each dataRow In reportManager.dtProcessed.Rows
+                        If reportManager.ReportGenerator.TotalRecordCount <= rowCount Then
+                            Exit For
+                        End If
+
                         ' Starting a new row
                         reportTable.WriteLine("    <Tr Class='Tr" & CStr((rowCount + 1) Mod 2) & "'>")
 
                         ' Reading and adding the column values
-                        If reportManager.ReportGenerator.TotalRecordCount < rowCount Then
-                            Exit For
-                        End If
 
                         For Each column In reportManager.dtProcessed.Columns
 
@@ -753,9 +756,9 @@ Friend Class Exporter
                         reportTable.WriteLine("    </Tr>")
                         rowCount = rowCount + 1
                     Next
-                    reportTable.WriteLine("   </Table>")
-                    reportTable.WriteLine("   <Br/>")
                 End If
+                reportTable.WriteLine("   </Table>")
+                reportTable.WriteLine("   <Br/>")
             Else
                 ' Without collected data, the column table is closed right after the header
                 ' row and the message follows.
@@ -775,6 +778,10 @@ Friend Class Exporter
         Catch ex As Exception
             ExportAsHtml = False
             reportManager.WriteToLog(_myName, System.Reflection.MethodBase.GetCurrentMethod().Name, CStr(Err.Number), ex.Message)
+        Finally
+            If Not reportTable Is Nothing Then
+                reportTable.Close()
+            End If
         End Try
     End Function
 
@@ -790,11 +797,11 @@ Friend Class Exporter
     End Function
 
     ''' <summary>
-    ''' Wraps the ToString text in double quotes; a Nothing argument raises
-    ''' NullReferenceException.
+    ''' Wraps the ToString text in double quotes and doubles any double quote inside it; a Nothing
+    ''' argument raises NullReferenceException.
     ''' </summary>
     Public Function DblQuotes(ByVal data As Object) As String
-        DblQuotes = """" & data.ToString & """"
+        DblQuotes = """" & Replace(data.ToString, """", """""") & """"
     End Function
 
     ''' <summary>

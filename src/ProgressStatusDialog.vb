@@ -15,8 +15,8 @@ Friend Class ProgressStatusDialog
     ''' <summary>
     ''' Refresh paints the wait label before generation starts. Generation runs synchronously on the
     ''' UI thread and blocks repainting until it returns. The name is matched case-insensitively and
-    ''' at most one branch matches. The dialog closes only after that generation returns without an
-    ''' exception.
+    ''' at most one branch matches. The dialog closes once that generation returns, or after an
+    ''' exception from it is logged.
     ''' </summary>
     Private Sub ProgressStatusDialog_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
@@ -45,6 +45,7 @@ Friend Class ProgressStatusDialog
 
         Catch ex As Exception
             Me._reportManager.WriteToLog(Me._myName, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Number.ToString, ex.Message)
+            Me.Close()
         End Try
 
     End Sub

@@ -226,6 +226,7 @@ Friend Class frmMain
             reportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), ex.Message)
         Finally
             If exportOptionsDialog IsNot Nothing Then
+                exportOptionsDialog.Dispose()
                 exportOptionsDialog = Nothing
             End If
         End Try
@@ -242,6 +243,7 @@ Friend Class frmMain
             reportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), ex.Message)
         Finally
             If reportSettingsDialog IsNot Nothing Then
+                reportSettingsDialog.Dispose()
                 reportSettingsDialog = Nothing
             End If
         End Try
@@ -348,6 +350,7 @@ Friend Class frmMain
             reportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), ex.Message)
         Finally
             If exportOptionsDialog IsNot Nothing Then
+                exportOptionsDialog.Dispose()
                 exportOptionsDialog = Nothing
             End If
         End Try
@@ -364,6 +367,7 @@ Friend Class frmMain
             reportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), ex.Message)
         Finally
             If reportSettingsDialog IsNot Nothing Then
+                reportSettingsDialog.Dispose()
                 reportSettingsDialog = Nothing
             End If
         End Try
@@ -697,6 +701,7 @@ Friend Class frmMain
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message, MethodBase.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If rdlContent IsNot Nothing Then

@@ -22,7 +22,7 @@ Public Class ExportTests
         Dim source As New DataTable("Sales")
         source.Columns.Add("Product", GetType(String))
         source.Columns.Add("Amount", GetType(Integer))
-        source.Rows.Add("Apples", 3) : source.Rows.Add("Pears", 4) : source.Rows.Add("O'Neil plums", 5)
+        source.Rows.Add("Apples", 3) : source.Rows.Add("Pears ""Conference""", 4) : source.Rows.Add("O'Neil plums", 5)
         _reportManager.GenereateReportDefinitionUsingDataTable(source)
     End Sub
 
@@ -68,7 +68,7 @@ Public Class ExportTests
         Assert.Equal(DialogResult.OK, dialog.DialogResult)
         Assert.Equal(1, _messageCount)
         Assert.StartsWith("""Fruit App 2.1"",""", lines(0))
-        Assert.Equal({"", """Report Name:"",""Fruit - Sales""", "", """Product"",""Amount""", """Apples"",""3""", """Pears"",""4""", """O'Neil plums"",""5"""}, lines.Skip(1).Take(7).ToArray())
+        Assert.Equal({"", """Report Name:"",""Fruit - Sales""", "", """Product"",""Amount""", """Apples"",""3""", """Pears """"Conference"""""",""4""", """O'Neil plums"",""5"""}, lines.Skip(1).Take(7).ToArray())
     End Sub
 
     <Fact>
@@ -91,7 +91,7 @@ Public Class ExportTests
         Assert.Equal({"Product Name|Fruit App", "Product Version|2.1"}, header.Take(2).ToArray())
         Assert.StartsWith("Report Date|", header(2))
         Assert.Equal("Report Name|Fruit - Sales", header(3))
-        Assert.Equal({"Apples|3", "Pears|4", "O'Neil plums|5"}, ReadTable("sales.mdb", "Fruit___Sales").ToArray())
+        Assert.Equal({"Apples|3", "Pears ""Conference""|4", "O'Neil plums|5"}, ReadTable("sales.mdb", "Fruit___Sales").ToArray())
         Assert.Equal("", ErrorLog.ReadText(_folder))
     End Sub
 
@@ -99,7 +99,8 @@ Public Class ExportTests
     Public Sub SecondMdbExportFindsTheHeaderTableAndLeavesIt()
         Export("MDB", "sales.mdb")
         _reportManager.ReportHeadersData("Region", "North")
-        Export("MDB", "sales.mdb")
+
+        Assert.False(New Exporter().ExportAsMdb(Path.Combine(_folder, "sales.mdb"), "", _reportManager))
 
         Assert.Equal(4, ReadTable("sales.mdb", "Fruit___SalesHeader").Count)
         Assert.Equal(3, ReadTable("sales.mdb", "Fruit___Sales").Count)
