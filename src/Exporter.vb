@@ -708,7 +708,6 @@ Friend Class Exporter
                         reportTable.WriteLine("    <Tr Class='Tr" & CStr((rowCount + 1) Mod 2) & "'>")
 
                         ' Reading and adding the column values
-
                         For Each column In reportManager.dtProcessed.Columns
 
                             If count >= 1 Then
