@@ -1,7 +1,7 @@
 Friend Class Exporter
     ''' <summary>
-    ''' These are the ADO cursor type (forward-only) and lock type (optimistic). The
-    ''' Recordset.Open calls pass the same values as the literals 0 and 3.
+    ''' These are the ADO cursor type (forward-only) and lock type (optimistic) that the
+    ''' Recordset.Open calls pass.
     ''' </summary>
     Private Const AD_OPEN_FORWARD_ONLY As Integer = 0
     Private Const AD_LOCK_OPTIMISTIC As Integer = 3
@@ -9,12 +9,12 @@ Friend Class Exporter
     Private _reportHeaderTableName As String = "" ' Name of header table
 
     ''' <summary>
-    ''' COLUMN_1 and COLUMN_2 must match the column names in the header table's Create Table
-    ''' text, since the recordset fields are looked up by these names.
+    ''' HEADER_NAME_COLUMN and HEADER_VALUE_COLUMN must match the column names in the header
+    ''' table's Create Table text, since the recordset fields are looked up by these names.
     ''' </summary>
-    Const COLUMN_1 As String = "Header Name"
+    Const HEADER_NAME_COLUMN As String = "Header Name"
 
-    Const COLUMN_2 As String = "Header Value"
+    Const HEADER_VALUE_COLUMN As String = "Header Value"
 
     ''' <summary>
     ''' Source name written with every log entry from this class.
@@ -178,10 +178,10 @@ Friend Class Exporter
                     objConnection.execute(queryStr)
                 End If
 
-3:                  If reportManager.ReportGenerator.IsDataCollected AndAlso reportManager.ReportGenerator.TotalRowsCountInDataTable <> 0 Then
+                If reportManager.ReportGenerator.IsDataCollected AndAlso reportManager.ReportGenerator.TotalRowsCountInDataTable <> 0 Then
                     ' Create a new recordset
                     myRecordSet = CreateObject("ADODB.Recordset")
-                    myRecordSet.open("Select * from [" & dataTableName & "]", objConnection, 0, 3)
+                    myRecordSet.open("Select * from [" & dataTableName & "]", objConnection, AD_OPEN_FORWARD_ONLY, AD_LOCK_OPTIMISTIC)
 
                     If Not myRecordSet Is Nothing AndAlso myRecordSet.state = 1 Then
                         ' Crate rows for the recordset
@@ -276,24 +276,24 @@ Friend Class Exporter
 
                 myRecordSet = CreateObject("ADODB.Recordset")
                 If Not myRecordSet Is Nothing Then
-                    myRecordSet.open("Select * from [" & headerTableName & "]", objConnection, 0, 3)
+                    myRecordSet.open("Select * from [" & headerTableName & "]", objConnection, AD_OPEN_FORWARD_ONLY, AD_LOCK_OPTIMISTIC)
                     If myRecordSet.state = 1 Then
                         myRecordSet.addnew()
-                        myRecordSet(COLUMN_1) = "Product Name"
-                        myRecordSet(COLUMN_2) = reportManager.ReportGenerator.ApplicationName
+                        myRecordSet(HEADER_NAME_COLUMN) = "Product Name"
+                        myRecordSet(HEADER_VALUE_COLUMN) = reportManager.ReportGenerator.ApplicationName
                         myRecordSet.addnew()
-                        myRecordSet(COLUMN_1) = "Product Version"
-                        myRecordSet(COLUMN_2) = reportManager.ReportGenerator.ApplicationVersion
+                        myRecordSet(HEADER_NAME_COLUMN) = "Product Version"
+                        myRecordSet(HEADER_VALUE_COLUMN) = reportManager.ReportGenerator.ApplicationVersion
                         myRecordSet.addnew()
-                        myRecordSet(COLUMN_1) = "Report Date"
-                        myRecordSet(COLUMN_2) = reportManager.ReportGenerator.CurrentDateTime
+                        myRecordSet(HEADER_NAME_COLUMN) = "Report Date"
+                        myRecordSet(HEADER_VALUE_COLUMN) = reportManager.ReportGenerator.CurrentDateTime
                         ' With no report headers, only the three fixed rows are written.
                         If reportManager.ReportGenerator.lstReportHeaders.Count <> 0 Then
                             Dim i As Integer
                             For i = 0 To reportManager.ReportGenerator.lstReportHeaders.Count - 1
                                 myRecordSet.addnew()
-                                myRecordSet(COLUMN_1) = reportManager.ReportGenerator.lstReportHeaders(i).HeaderName.ToString
-                                myRecordSet(COLUMN_2) = reportManager.ReportGenerator.lstReportHeaders(i).HeaderValue.ToString
+                                myRecordSet(HEADER_NAME_COLUMN) = reportManager.ReportGenerator.lstReportHeaders(i).HeaderName.ToString
+                                myRecordSet(HEADER_VALUE_COLUMN) = reportManager.ReportGenerator.lstReportHeaders(i).HeaderValue.ToString
                             Next
                         End If
                         ' As in the data table, each AddNew saved the row before it, and this
@@ -433,7 +433,6 @@ Friend Class Exporter
     ''' </summary>
     Friend Function ExportAsCsv(ByVal fileName As String, ByVal reportManager As Main) As Boolean
         Dim column As DataColumn
-        Dim output As IO.StreamWriter
         Dim colValue As String = ""
 
         Dim count As Integer
@@ -444,32 +443,30 @@ Friend Class Exporter
         Dim j As Integer
         Try
             ExportAsCsv = False
-1:              output = IO.File.CreateText(fileName)
-            reportTable = output
-2:              reportTable.WriteLine(DblQuotes(reportManager.ReportGenerator.ApplicationName & " " & CStr(reportManager.ReportGenerator.ApplicationVersion)) & "," & DblQuotes(reportManager.ReportGenerator.CurrentDateTime))
+            reportTable = IO.File.CreateText(fileName)
+            reportTable.WriteLine(DblQuotes(reportManager.ReportGenerator.ApplicationName & " " & CStr(reportManager.ReportGenerator.ApplicationVersion)) & "," & DblQuotes(reportManager.ReportGenerator.CurrentDateTime))
             ' Empty line
             reportTable.WriteLine("")
             ' Report Headers
-3:              For j = 0 To reportManager.ReportGenerator.lstReportHeaders.Count - 1
+            For j = 0 To reportManager.ReportGenerator.lstReportHeaders.Count - 1
                 reportTable.WriteLine(Me.DblQuotes(reportManager.ReportGenerator.lstReportHeaders(j).HeaderName & ":") & "," & Me.DblQuotes(reportManager.ReportGenerator.lstReportHeaders(j).HeaderValue))
             Next
             ' Empty line
             reportTable.WriteLine("")
 
-            ' count1 is the number of selected columns. The comma is left off the column whose
-            ' running count equals it, so count1 must match how many columns the
-            ' lstTableFinalProperties filter lets through. For example, three selected columns
-            ' give "A","B","C".
-            Dim count1 As Integer = 0
-            count1 = reportManager.ReportGenerator.lstSelectedColumnNames.Count
+            ' The comma is left off the column whose running count equals selectedColumnCount, so
+            ' it must match how many columns the lstTableFinalProperties filter lets through. For
+            ' example, three selected columns give "A","B","C".
+            Dim selectedColumnCount As Integer = 0
+            selectedColumnCount = reportManager.ReportGenerator.lstSelectedColumnNames.Count
 
             For Each dataTable In reportManager.dsReportDataSet.Tables
                 For Each column In dataTable.Columns
-                    If count1 >= 1 Then
+                    If selectedColumnCount >= 1 Then
                         For Each tableProperties As ReportSettings.TableProperties In reportManager.ReportGenerator.lstTableFinalProperties
                             If tableProperties.ColumnName = column.ToString Then
                                 count += 1
-                                If count = count1 Then
+                                If count = selectedColumnCount Then
                                     reportTable.Write(Me.DblQuotes(column.ToString))
                                 Else
                                     reportTable.Write(Me.DblQuotes(column.ToString) & ",")
@@ -500,7 +497,7 @@ Friend Class Exporter
             If reportManager.ReportGenerator.IsDataCollected Then
 
                 If reportManager.ReportGenerator.TotalRowsCountInDataTable <> 0 Then
-6:                      For Each dataRow In reportManager.dtProcessed.Rows
+                    For Each dataRow In reportManager.dtProcessed.Rows
 
                         ' Same cap as the database export: rows stop once TotalRecordCount
                         ' have been written.
@@ -510,7 +507,7 @@ Friend Class Exporter
 
                         For Each column In reportManager.dtProcessed.Columns
 
-                            If count1 >= 1 Then
+                            If selectedColumnCount >= 1 Then
                                 For Each tableProperties As ReportSettings.TableProperties In reportManager.ReportGenerator.lstTableFinalProperties
                                     If tableProperties.ColumnName.ToString = column.ToString Then
                                         count += 1
@@ -518,14 +515,14 @@ Friend Class Exporter
                                             ' A null cell is written as an empty quoted field,
                                             ' "".
                                             colValue = ""
-                                            If count = count1 Then
+                                            If count = selectedColumnCount Then
                                                 reportTable.Write(Me.DblQuotes(colValue))
                                             Else
                                                 reportTable.Write(Me.DblQuotes(colValue) & ",")
                                             End If
                                         Else
                                             colValue = dataRow(column.ToString).ToString
-                                            If count = count1 Then
+                                            If count = selectedColumnCount Then
                                                 reportTable.Write(Me.DblQuotes(colValue))
                                             Else
                                                 reportTable.Write(Me.DblQuotes(colValue) & ",")
@@ -560,7 +557,7 @@ Friend Class Exporter
                     Next
                 End If
             Else
-4:                  If reportManager.ReportGenerator.TotalRowsCountInDataTable = 0 Then
+                If reportManager.ReportGenerator.TotalRowsCountInDataTable = 0 Then
                     ' This message is written only when no data was collected and the row
                     ' count is zero. In every other case without rows, the file ends after the
                     ' column names.
@@ -570,7 +567,7 @@ Friend Class Exporter
 
             ' End of table
             reportTable.WriteLine("")
-7:              reportTable.Close()
+            reportTable.Close()
 
             ExportAsCsv = True
             reportTable = Nothing
@@ -593,7 +590,6 @@ Friend Class Exporter
     ''' </summary>
     Friend Function ExportAsHtml(ByVal fileName As String, ByVal reportManager As Main) As Boolean
         Dim column As DataColumn
-        Dim output As IO.StreamWriter
         Dim colValue As String = ""
 
         Dim count As Integer
@@ -605,15 +601,12 @@ Friend Class Exporter
         Try
             ExportAsHtml = False
 
-            output = IO.File.CreateText(fileName)
-            ' reportTable and output are the same writer, so column headers written through
-            ' output land in order with the rest of the page.
-            reportTable = output
-0:              reportTable.WriteLine("<Html>")
+            reportTable = IO.File.CreateText(fileName)
+            reportTable.WriteLine("<Html>")
             reportTable.WriteLine(" <Head>")
             reportTable.WriteLine("  <Title>" & CStr(reportManager.ReportGenerator.ReportName) & "</Title>")
             reportTable.WriteLine(" </Head>")
-1:              reportTable.WriteLine("  <Style>")
+            reportTable.WriteLine("  <Style>")
             reportTable.WriteLine("  <!--")
             reportTable.WriteLine("  HR     {Height:1Px;Width:100%;}")
             reportTable.WriteLine("  Table  {Width:100%;Border-Collapse:Collapse;Border:1px Outset}")
@@ -627,9 +620,9 @@ Friend Class Exporter
             reportTable.WriteLine("  .Tr1    {BackGround-Color:#EEEEEE}")
             reportTable.WriteLine("  -->")
             reportTable.WriteLine("  </Style>")
-2:              reportTable.WriteLine(" <Body>")
+            reportTable.WriteLine(" <Body>")
 
-3:              reportTable.WriteLine("  <Table Class='TableNone'Border='1'>")
+            reportTable.WriteLine("  <Table Class='TableNone'Border='1'>")
             reportTable.WriteLine("    <Tr>")
 
             reportTable.WriteLine("    <Td Class='TdNone'><Font Size='4'><B>" & _
@@ -639,10 +632,10 @@ Friend Class Exporter
             reportTable.WriteLine("    </Tr>")
             reportTable.WriteLine("    <Tr><Td Class='TdNone' Colspan='3'><Hr/></Td></Tr>")
             reportTable.WriteLine("    <Tr>")
-4:              reportTable.WriteLine("    <Td Class='TdNone' ColSpan='3'>")
+            reportTable.WriteLine("    <Td Class='TdNone' ColSpan='3'>")
 
             ' Report headers
-5:              reportTable.WriteLine("    <Table Border='1' Class='TableInfo'>")
+            reportTable.WriteLine("    <Table Border='1' Class='TableInfo'>")
             reportTable.WriteLine("    </Tr>")
             For j = 0 To reportManager.ReportGenerator.lstReportHeaders.Count - 1
                 ' With more than three headers, a horizontal rule and a new header table start
@@ -669,7 +662,7 @@ Friend Class Exporter
             reportTable.WriteLine("    </Table>")
 
             reportTable.WriteLine("   <Br>")
-7:              reportTable.WriteLine("   <Table>")
+            reportTable.WriteLine("   <Table>")
             ' Columns Names
             reportTable.WriteLine("    <Tr>")
 
@@ -683,11 +676,11 @@ Friend Class Exporter
                     If count >= 1 Then
                         For Each tableProperties As ReportSettings.TableProperties In reportManager.ReportGenerator.lstTableFinalProperties
                             If tableProperties.ColumnName = column.ToString Then
-                                output.WriteLine("     <Th>" & column.ToString & "</Th>")
+                                reportTable.WriteLine("     <Th>" & column.ToString & "</Th>")
                             End If
                         Next
                     Else
-                        output.WriteLine("     <Th>" & column.ToString & "</Th>")
+                        reportTable.WriteLine("     <Th>" & column.ToString & "</Th>")
                     End If
                 Next
             Next
@@ -766,7 +759,7 @@ Friend Class Exporter
                 reportTable.WriteLine("   <Font Color='Red'>No data is available</Font><Br><Br>")
             End If
             ' End of table
-8:              reportTable.WriteLine("   <Br/><Font style='width:100%;background-color:#ffeee0;text-align:center'>End of report</Font>")
+            reportTable.WriteLine("   <Br/><Font style='width:100%;background-color:#ffeee0;text-align:center'>End of report</Font>")
             reportTable.WriteLine(" </Body>")
             reportTable.WriteLine("</Html>")
             reportTable.Close()
@@ -784,7 +777,7 @@ Friend Class Exporter
         End Try
     End Function
 
-    Friend Function ExportAsXml1(ByVal fileName As String, ByVal reportManager As Main) As Boolean
+    Friend Function ExportAsXml(ByVal fileName As String, ByVal reportManager As Main) As Boolean
     End Function
 
     ''' <summary>
