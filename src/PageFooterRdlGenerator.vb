@@ -7,7 +7,7 @@ Friend Class PageFooterRdlGenerator
     Public Const LINE_NAME As String = "Field"
 
 
-    Private Const BACKGROUND_COLOR_SILVER As String = "Silver"
+    Private Const BORDER_COLOR_SILVER As String = "Silver"
 
     Public Sub New(ByVal reportGenerator As RdlGenerator)
         Try
@@ -46,8 +46,8 @@ Friend Class PageFooterRdlGenerator
 
     Friend Function CreateReportPageFooterLine() As Rdl.LineType
         Dim Line As New Rdl.LineType
-        Dim dblTop As Double = 0
-        Dim dblLeft As Double = 0.4
+        Dim dblLeft As Double = 0
+        Dim dblTop As Double = 0.4
         Dim dblWidth As Double = 5.595
         Dim dblHeight As Double = 0
 
@@ -58,9 +58,7 @@ Friend Class PageFooterRdlGenerator
             miCellTextboxIndex += 1
             Line.Name = LINE_NAME & miCellTextboxIndex
 
-            ' Values pair with element names by position, not by variable name. The first entry is
-            ' emitted as Left and the second as Top.
-            Line.Items = New Object() {dblTop & "in", dblLeft & "in", dblWidth & "in", CreateReportPageFooterLineStyle(), dblHeight & "in"}
+            Line.Items = New Object() {dblLeft & "in", dblTop & "in", dblWidth & "in", CreateReportPageFooterLineStyle(), dblHeight & "in"}
             Line.ItemsElementName = New Rdl.ItemsChoiceType11() {Rdl.ItemsChoiceType11.Left, Rdl.ItemsChoiceType11.Top, Rdl.ItemsChoiceType11.Width, Rdl.ItemsChoiceType11.Style, Rdl.ItemsChoiceType11.Height}
         Catch ex As Exception
             Me._reportGenerator.ReportManager.WriteToLog(Me._myName, System.Reflection.MethodBase.GetCurrentMethod().Name, Err.Number.ToString, ex.Message)
@@ -80,7 +78,7 @@ Friend Class PageFooterRdlGenerator
 
     Friend Function CreateReportPageFooterLineStyleBorderColor() As Rdl.BorderColorStyleWidthType
         Dim PageFooterLineStyleBorderColor As New Rdl.BorderColorStyleWidthType
-        PageFooterLineStyleBorderColor.Items = New Object() {BACKGROUND_COLOR_SILVER}
+        PageFooterLineStyleBorderColor.Items = New Object() {BORDER_COLOR_SILVER}
         ' Default sets the color for every side, since no side-specific entry is given.
         PageFooterLineStyleBorderColor.ItemsElementName = New Rdl.ItemsChoiceType3() {Rdl.ItemsChoiceType3.Default}
         Return PageFooterLineStyleBorderColor

@@ -79,8 +79,8 @@ Friend Class PageHeaderRdlGenerator
     End Function
 
     Friend Function CreateReportPageHeaderLine() As Rdl.LineType
-        Dim dblTop As Double = 0
-        Dim dblLeft As Double = 0.26
+        Dim dblLeft As Double = 0
+        Dim dblTop As Double = 0.26
         Dim dblWidth As Double = 5.595
         Dim dblHeight As Double = 0
         Dim Line As New Rdl.LineType
@@ -90,9 +90,8 @@ Friend Class PageHeaderRdlGenerator
             miCellTextboxIndex += 1
             Line.Name = LINE_NAME & miCellTextboxIndex
 
-            ' Values pair with element names by position, not by variable name: the first entry
-            ' becomes Left and the second becomes Top. Height 0 keeps the line horizontal.
-            Line.Items = New Object() {dblTop & "in", dblLeft & "in", dblWidth & "in", dblHeight & "in", CreateReportPageHeaderLineStyle}
+            ' Height 0 keeps the line horizontal.
+            Line.Items = New Object() {dblLeft & "in", dblTop & "in", dblWidth & "in", dblHeight & "in", CreateReportPageHeaderLineStyle}
             Line.ItemsElementName = New Rdl.ItemsChoiceType11() {Rdl.ItemsChoiceType11.Left, Rdl.ItemsChoiceType11.Top, Rdl.ItemsChoiceType11.Width, Rdl.ItemsChoiceType11.Height, Rdl.ItemsChoiceType11.Style}
 
         Catch ex As Exception
