@@ -12,7 +12,7 @@ Friend Class TableRdlGenerator
     ''' Holds a colour name taken from the generator in the constructor; it is written as the
     ''' BorderColor of header and footer cells.
     ''' </summary>
-    Public ReportLineBorderStyle As String = ""
+    Public ReportLineBorderColor As String = ""
 
     Private _reportGenerator As RdlGenerator
     ''' <summary>
@@ -51,7 +51,6 @@ Friend Class TableRdlGenerator
         ' set before it, possibly only its name.
         Dim objTable As New Rdl.TableType
         Dim dblTop As Double
-        Dim dblWidth As Double
         Dim dblHeight As Double
         Dim dblLeft As Double = 0
 
@@ -331,7 +330,7 @@ Friend Class TableRdlGenerator
 
         ' Items and ItemsElementName are matched by position, so the fourth item, "Gainsboro",
         ' becomes the BackgroundColor.
-        objTableHeaderTableCellTextboxStyle.Items = New Object() {CreateTableHeaderCellTextboxStyleBorderStyle(), strPaddingLeft, strPaddingBottom, "Gainsboro", strPaddingRight, strPaddingRight, strFontFamily, strFontWeight, strFontSize, CreateTableHeaderCellTextboxStyleBorderColor()}
+        objTableHeaderTableCellTextboxStyle.Items = New Object() {CreateTableHeaderCellTextboxStyleBorderStyle(), strPaddingLeft, strPaddingBottom, "Gainsboro", strPaddingRight, strPaddingTop, strFontFamily, strFontWeight, strFontSize, CreateTableHeaderCellTextboxStyleBorderColor()}
         objTableHeaderTableCellTextboxStyle.ItemsElementName = New Rdl.ItemsChoiceType5() {Rdl.ItemsChoiceType5.BorderStyle, Rdl.ItemsChoiceType5.PaddingLeft, Rdl.ItemsChoiceType5.PaddingBottom, Rdl.ItemsChoiceType5.BackgroundColor, Rdl.ItemsChoiceType5.PaddingRight, Rdl.ItemsChoiceType5.PaddingTop, Rdl.ItemsChoiceType5.FontFamily, Rdl.ItemsChoiceType5.FontWeight, Rdl.ItemsChoiceType5.FontSize, Rdl.ItemsChoiceType5.BorderColor}
 
         Return objTableHeaderTableCellTextboxStyle
@@ -356,7 +355,7 @@ Friend Class TableRdlGenerator
 
         Dim objTableHeaderCellTextboxStyleBorderColor As New Rdl.BorderColorStyleWidthType
         ' Header cell borders take the colour name read in the constructor.
-        objTableHeaderCellTextboxStyleBorderColor.Items = New Object() {ReportLineBorderStyle}
+        objTableHeaderCellTextboxStyleBorderColor.Items = New Object() {ReportLineBorderColor}
         objTableHeaderCellTextboxStyleBorderColor.ItemsElementName = New Rdl.ItemsChoiceType3() {Rdl.ItemsChoiceType3.Default}
 
         Return objTableHeaderCellTextboxStyleBorderColor
@@ -482,7 +481,7 @@ Friend Class TableRdlGenerator
         strPaddingRight = "2pt"
         strPaddingTop = "2pt"
 
-        objTableFooterTableCellTextboxStyle.Items = New Object() {CreateTableFooterCellTextboxStyleBorderStyle(), CreateTableFooterCellTextboxStyleBorderWidth(), strPaddingLeft, strPaddingBottom, strPaddingRight, strPaddingRight, strFontFamily, strFontWeight, strFontSize, CreateTableFooterCellTextboxStyleBorderColor()}
+        objTableFooterTableCellTextboxStyle.Items = New Object() {CreateTableFooterCellTextboxStyleBorderStyle(), CreateTableFooterCellTextboxStyleBorderWidth(), strPaddingLeft, strPaddingBottom, strPaddingRight, strPaddingTop, strFontFamily, strFontWeight, strFontSize, CreateTableFooterCellTextboxStyleBorderColor()}
         objTableFooterTableCellTextboxStyle.ItemsElementName = New Rdl.ItemsChoiceType5() {Rdl.ItemsChoiceType5.BorderStyle, Rdl.ItemsChoiceType5.BorderWidth, Rdl.ItemsChoiceType5.PaddingLeft, Rdl.ItemsChoiceType5.PaddingBottom, Rdl.ItemsChoiceType5.PaddingRight, Rdl.ItemsChoiceType5.PaddingTop, Rdl.ItemsChoiceType5.FontFamily, Rdl.ItemsChoiceType5.FontWeight, Rdl.ItemsChoiceType5.FontSize, Rdl.ItemsChoiceType5.BorderColor}
 
         Return objTableFooterTableCellTextboxStyle
@@ -494,7 +493,7 @@ Friend Class TableRdlGenerator
     Friend Function CreateTableFooterCellTextboxStyleBorderColor() As Rdl.BorderColorStyleWidthType
 
         Dim objTableFooterCellTextboxStyleBorderColor As New Rdl.BorderColorStyleWidthType
-        objTableFooterCellTextboxStyleBorderColor.Items = New Object() {ReportLineBorderStyle}
+        objTableFooterCellTextboxStyleBorderColor.Items = New Object() {ReportLineBorderColor}
         objTableFooterCellTextboxStyleBorderColor.ItemsElementName = New Rdl.ItemsChoiceType3() {Rdl.ItemsChoiceType3.Default}
 
         Return objTableFooterCellTextboxStyleBorderColor
@@ -636,9 +635,9 @@ Friend Class TableRdlGenerator
 
         Dim objTableDetailsTableCellTextbox As New Rdl.TextboxType
         Dim strConditionalText As String
-        Dim index1 As Integer
+        Dim columnIndex As Integer
         Dim objCanGrow As Boolean = True
-        Dim stTebleFieldName As String = "=Fields!" & TEXTBOX_NAME & index & ".Value"
+        Dim stTableFieldName As String = "=Fields!" & TEXTBOX_NAME & index & ".Value"
 
         objTableDetailsTableCellTextbox.Name = "FieldValue" & index
 
@@ -647,13 +646,13 @@ Friend Class TableRdlGenerator
         ' only when it and every column to its left equal the previous row. For index 2 the
         ' condition needs Field2, Field1 and Field0 all to match the previous row. A value is
         ' therefore never blanked when an earlier column changed.
-        For index1 = index To 0 Step -1
+        For columnIndex = index To 0 Step -1
             ' strConditionalText starts as Nothing, which VB compares equal to "", so the first
             ' term is written without a leading " and ".
             If strConditionalText = "" Then
-                strConditionalText = "(Fields!" & TEXTBOX_NAME & index1 & ".Value = previous(Fields!" & TEXTBOX_NAME & index1 & ".Value)) "
+                strConditionalText = "(Fields!" & TEXTBOX_NAME & columnIndex & ".Value = previous(Fields!" & TEXTBOX_NAME & columnIndex & ".Value)) "
             Else
-                strConditionalText = strConditionalText & " and " & "(Fields!" & TEXTBOX_NAME & index1 & ".Value = previous(Fields!" & TEXTBOX_NAME & index1 & ".Value)) "
+                strConditionalText = strConditionalText & " and " & "(Fields!" & TEXTBOX_NAME & columnIndex & ".Value = previous(Fields!" & TEXTBOX_NAME & columnIndex & ".Value)) "
             End If
         Next
 
@@ -665,7 +664,7 @@ Friend Class TableRdlGenerator
         Else
             ' Style comes before CanGrow here, unlike the header textbox; the ItemsElementName on
             ' the next line follows the same order.
-            objTableDetailsTableCellTextbox.Items = New Object() {stTebleFieldName, CreateTableDetailsTableCellTextboxStyle(index, isHideRepeatedValues, isMergeCells), objCanGrow}
+            objTableDetailsTableCellTextbox.Items = New Object() {stTableFieldName, CreateTableDetailsTableCellTextboxStyle(index, isHideRepeatedValues, isMergeCells), objCanGrow}
             objTableDetailsTableCellTextbox.ItemsElementName = New Rdl.ItemsChoiceType14() {Rdl.ItemsChoiceType14.Value, Rdl.ItemsChoiceType14.Style, Rdl.ItemsChoiceType14.CanGrow}
         End If
 
@@ -718,7 +717,7 @@ Friend Class TableRdlGenerator
 
         Dim objTableCellTextboxStyleBorderStyle As New Rdl.BorderColorStyleWidthType
         Dim strConditionalText As String
-        Dim index1 As Integer
+        Dim columnIndex As Integer
 
         ' Merging works by hiding the borders between repeated rows, not by joining cells.
         If isMergeCells = True Then
@@ -726,11 +725,11 @@ Friend Class TableRdlGenerator
             strConditionalText = Nothing
             ' This is the same condition as the hide-repeated value expression: this column and
             ' all columns to its left must equal the previous row.
-            For index1 = index To 0 Step -1
+            For columnIndex = index To 0 Step -1
                 If strConditionalText = "" Then
-                    strConditionalText = "(Fields!" & TEXTBOX_NAME & index1 & ".Value = previous(Fields!" & TEXTBOX_NAME & index1 & ".Value)) "
+                    strConditionalText = "(Fields!" & TEXTBOX_NAME & columnIndex & ".Value = previous(Fields!" & TEXTBOX_NAME & columnIndex & ".Value)) "
                 Else
-                    strConditionalText = strConditionalText & " and " & "(Fields!" & TEXTBOX_NAME & index1 & ".Value = previous(Fields!" & TEXTBOX_NAME & index1 & ".Value)) "
+                    strConditionalText = strConditionalText & " and " & "(Fields!" & TEXTBOX_NAME & columnIndex & ".Value = previous(Fields!" & TEXTBOX_NAME & columnIndex & ".Value)) "
                 End If
             Next
 
@@ -1122,8 +1121,8 @@ Friend Class TableRdlGenerator
         Try
             _reportGenerator = reportGenerator
             ' The colour is read once here, so later changes on the generator do not reach the
-            ' cell borders unless ReportLineBorderStyle is set again.
-            ReportLineBorderStyle = _reportGenerator.ReportBorderLineColorName.ToString()
+            ' cell borders unless ReportLineBorderColor is set again.
+            ReportLineBorderColor = _reportGenerator.ReportBorderLineColorName.ToString()
         Catch exception As Exception
             _reportGenerator.ReportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod().Name, Err.Number.ToString(), exception.Message)
         End Try
