@@ -275,8 +275,7 @@ Friend Class ChartRdlGenerator
         ' a non-null object even when filling it fails. The failure is only logged.
         CreateBodyReportItemsChart = New RDL.ChartType
 
-        ' These sizes are in inches. Below, each one is written as CStr of the number followed by
-        ' "in".
+        ' These sizes are in inches. Below, each one is written as the number followed by "in".
         Dim chartHeight As Double = 7
         Dim chartLeft As Double
         ' A PointWidth of 0 is written as it is.
@@ -303,7 +302,7 @@ Friend Class ChartRdlGenerator
             ' becomes. Both arrays must keep the same length and order. Inserting or moving an
             ' entry in only one of them writes values under the wrong elements, for example the
             ' height string under Left.
-            CreateBodyReportItemsChart.Items = New Object() {CreateChartLegend(), _chartSubType, CreateChartTitle(), CStr(chartHeight) & "in", CreateChartCategoryAxis(), chartPointWidth, CStr(chartLeft) & "in", CreateChartThreeDProperties(), _reportGenerator.DatasetName, CreateChartSeriesGroupings(), CStr(chartTop) & "in", CreateChartPlotArea(), CreateChartValueAxis(), _chartType, CStr(chartWidth) & "in", CreateChartCategoryGroupings(), _chartTypePalette, CreateChartData(), CreateChartStyle()}
+            CreateBodyReportItemsChart.Items = New Object() {CreateChartLegend(), _chartSubType, CreateChartTitle(), chartHeight & "in", CreateChartCategoryAxis(), chartPointWidth, chartLeft & "in", CreateChartThreeDProperties(), _reportGenerator.DatasetName, CreateChartSeriesGroupings(), chartTop & "in", CreateChartPlotArea(), CreateChartValueAxis(), _chartType, chartWidth & "in", CreateChartCategoryGroupings(), _chartTypePalette, CreateChartData(), CreateChartStyle()}
             CreateBodyReportItemsChart.ItemsElementName = New RDL.ItemsChoiceType27() {RDL.ItemsChoiceType27.Legend, RDL.ItemsChoiceType27.Subtype, RDL.ItemsChoiceType27.Title, RDL.ItemsChoiceType27.Height, RDL.ItemsChoiceType27.CategoryAxis, RDL.ItemsChoiceType27.PointWidth, RDL.ItemsChoiceType27.Left, RDL.ItemsChoiceType27.ThreeDProperties, RDL.ItemsChoiceType27.DataSetName, RDL.ItemsChoiceType27.SeriesGroupings, RDL.ItemsChoiceType27.Top, RDL.ItemsChoiceType27.PlotArea, RDL.ItemsChoiceType27.ValueAxis, RDL.ItemsChoiceType27.Type, RDL.ItemsChoiceType27.Width, RDL.ItemsChoiceType27.CategoryGroupings, RDL.ItemsChoiceType27.Palette, RDL.ItemsChoiceType27.ChartData, RDL.ItemsChoiceType27.Style}
 
         Catch ex As Exception
@@ -329,11 +328,6 @@ Friend Class ChartRdlGenerator
         Dim chart3DProjectionModeConverted As RDL.ThreeDPropertiesTypeProjectionMode
         Dim chart3DDrawingStyleConverted As RDL.ThreeDPropertiesTypeDrawingStyle
         Dim chart3DShadingConverted As RDL.ThreeDPropertiesTypeShading
-
-        'Default Value for chart wall thickness percentage
-        Dim chart3DWallThicknessPercentage As UInteger = 19
-
-        Dim isChartThreeDEffectEnabled As Boolean = False
 
         Try
             'Assign Chart3DProjectionMode

@@ -322,8 +322,7 @@ Friend Class RdlGenerator
 	''' </summary>
 	Public ReadOnly Property DatasetName() As String
 		Get
-			Dim strDatasetName As String = "MyDataSet"
-			Return strDatasetName
+			Return "MyDataSet"
 		End Get
 	End Property
 
