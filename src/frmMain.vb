@@ -175,7 +175,7 @@ Friend Class frmMain
                 innerException = innerException.InnerException
             Loop
             errorSource = "Report Error"
-            reportManager.WriteToLog("Pelvera RVM - " & errorSource, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), errorMessage)
+            reportManager.WriteToLog(ERRLOG_PREFIX_NAME & errorSource, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), errorMessage)
         Catch ex As Exception
             ' Rethrows with the original exception kept as the inner exception.
             Throw New Exception(ex.Message, ex)
@@ -473,9 +473,9 @@ Friend Class frmMain
             ReconstructReportViewerToolStrip = False
             For Each toolbarContainer As Control In Me.rvMain.Controls
                 For Each innerContainer As Control In toolbarContainer.Controls
-                    For Each temp As Control In innerContainer.Controls
-                        If temp.Name = "reportToolBar" Then
-                            For Each toolbarControl As Control In temp.Controls
+                    For Each reportToolBar As Control In innerContainer.Controls
+                        If reportToolBar.Name = "reportToolBar" Then
+                            For Each toolbarControl As Control In reportToolBar.Controls
                                 If toolbarControl.Name = "toolStrip1" Then
                                     Dim toolbar = CType(toolbarControl, ToolStrip)
                                     For Each tsiItem As ToolStripItem In toolbar.Items
@@ -922,31 +922,31 @@ Friend Class frmMain
     Private Sub SplitFilePathInfo(ByVal exportPath As String, ByRef directoryPath As String, ByRef fileName As String, ByRef fileTypeName As String)
         Try
             Dim i As Integer = 0
-            Dim c As String
-            Dim str As String
+            Dim pathPart As String
+            Dim fullFileName As String
             '-- Get Directory Path
             If exportPath <> "" Then
                 Dim pathParts() As String = Split(exportPath, "\", -1, CompareMethod.Text)
-                For Each c In pathParts
+                For Each pathPart In pathParts
                     If i < pathParts.Length - 1 Then
                         If i = pathParts.Length - 2 Then
                             ' The directory is appended to whatever directoryPath already holds,
                             ' so callers pass it empty. The last folder gets no trailing
                             ' backslash.
-                            directoryPath = directoryPath & c
+                            directoryPath = directoryPath & pathPart
                         Else
-                            directoryPath = directoryPath & c & "\"
+                            directoryPath = directoryPath & pathPart & "\"
                         End If
                         i += 1
                     End If
                 Next
-                str = pathParts.GetValue(pathParts.Length - 1).ToString
+                fullFileName = pathParts.GetValue(pathParts.Length - 1).ToString
                 '-- Get FileName and File Type
-                Dim firstSplit() As String = Split(str, ".", -1, CompareMethod.Text)
+                Dim fileNameParts() As String = Split(fullFileName, ".", -1, CompareMethod.Text)
                 ' Only the last two dot-separated pieces are used, so "a.b.pdf" gives fileName
                 ' "b". A name with no dot fails here, and the error is logged.
-                fileName = firstSplit.GetValue(firstSplit.Length - 2).ToString()
-                fileTypeName = firstSplit.GetValue(firstSplit.Length - 1).ToString()
+                fileName = fileNameParts.GetValue(fileNameParts.Length - 2).ToString()
+                fileTypeName = fileNameParts.GetValue(fileNameParts.Length - 1).ToString()
             End If
         Catch ex As Exception
             reportManager.WriteToLog(_myName, MethodBase.GetCurrentMethod.Name, Err.Number.ToString(), ex.Message)
