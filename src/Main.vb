@@ -165,7 +165,7 @@ Public Class Main
 
 #End Region
 
-#Region "Members the component's files call"
+#Region "Report generation, display and logging"
 
     Friend Sub GenereateReportDefinitionUsingCsvFile(ByVal sourceFilePath As String)
         CsvDataReader.ReadCsvFile(sourceFilePath, Me)
