@@ -14,19 +14,18 @@ Class CsvDataReader
     Private Shared _myName As String = "Pelvera RVM - CsvDataReader"
 
     Friend Shared Sub ReadCsvFile(ByVal sourceFilePath As String, ByVal reportManager As Main)
-        Dim i, j, counter2 As Integer
+        Dim i, j, columnPosition As Integer
         Dim source As String
         Dim QuotedData As String() = Nothing
         source = Nothing
         Dim initialProperties As List(Of ReportSettings.TableProperties)   'For Selecting all the fields while generating RDL
-        Dim fieldNames, columns As List(Of String)
+        Dim columns As List(Of String)
         Dim CsvRow As DataRow = Nothing
         Dim counter, lastRowIndex As Integer
         Dim totalRows As Integer = 0
 
         counter = 0
-        counter2 = 0
-        fieldNames = New List(Of String)()
+        columnPosition = 0
         columns = New List(Of String)()
         initialProperties = New List(Of ReportSettings.TableProperties)()
 
@@ -81,7 +80,7 @@ Class CsvDataReader
                                         Else
                                             reportManager.dtProcessed.Columns.Add(columns(i).ToString())
                                         End If
-                                        initialProperties.Add(New ReportSettings.TableProperties(j, columns(i).ToString(), 2, True, True, False, True))
+                                        initialProperties.Add(New ReportSettings.TableProperties(j, columns(i).ToString(), DataTableReader._dblDefaultColumnWidth, True, True, False, True))
                                         j += 1
                                     End If
                                     i += 1
@@ -96,14 +95,10 @@ Class CsvDataReader
                 End Using
             Catch ex As Exception
                 reportManager.WriteToLog(_myName, System.Reflection.MethodInfo.GetCurrentMethod.Name & " -  Store Column Names", Err.Number.ToString(), ex.Message)
-            Finally
-                If Not (fieldNames Is Nothing) Then
-                    fieldNames = Nothing
-                End If
             End Try
 
             Try
-                counter2 = 0
+                columnPosition = 0
                 Using reader As New TextFieldParser(sourceFilePath)
                     reader.TextFieldType = FieldType.Delimited
                     reader.SetDelimiters(",")
@@ -134,22 +129,22 @@ Class CsvDataReader
                                     CsvRow = reportManager.dtProcessed.NewRow()
                                     If Not QuotedData Is Nothing Then
                                         For Each source In QuotedData
-                                            If counter2 < columns.Count Then
+                                            If columnPosition < columns.Count Then
                                                 ' The value is converted to the column's type when
                                                 ' it is assigned. A value that does not convert, such
                                                 ' as an empty cell or text in a number column, leaves
                                                 ' the cell empty; text is logged.
-                                                If columns(counter2) <> Nothing Then
+                                                If columns(columnPosition) <> Nothing Then
                                                     Try
-                                                        CsvRow.Item(columns(counter2)) = source
+                                                        CsvRow.Item(columns(columnPosition)) = source
                                                     Catch ex As ArgumentException
                                                         If source <> "" Then reportManager.WriteToLog(_myName, System.Reflection.MethodInfo.GetCurrentMethod.Name & " - Add value in DataTable", Err.Number.ToString(), ex.Message)
                                                     End Try
                                                 End If
-                                                counter2 += 1
+                                                columnPosition += 1
                                             End If
                                         Next
-                                        counter2 = 0
+                                        columnPosition = 0
                                         ' The next record is read before this row is added. At end
                                         ' of file it returns Nothing, so any remaining passes add
                                         ' no rows.

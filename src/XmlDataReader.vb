@@ -62,7 +62,7 @@ Friend Class XmlDataReader
             For Each dr In _dsSourceDataSet.Tables("Properties").Rows(0).GetChildRows("Properties_Property")
                 reportManager.dtProcessed.Columns.Add(dr("Name").ToString, GetType(String))
                 ' The index follows the column order of dtProcessed.
-                lstFields.Add(New ReportSettings.TableProperties(i, dr("Name").ToString, 2, True, True, False, True))
+                lstFields.Add(New ReportSettings.TableProperties(i, dr("Name").ToString, DataTableReader._dblDefaultColumnWidth, True, True, False, True))
                 i += 1
             Next
 
